@@ -133,7 +133,15 @@ Public Class SetJsonStringForm
 #Region "other forms specific code"
 
     Private Sub GetProviderEmail()
-
+        ' A link without an e-mail address takes the chosen provider's.
+        Dim row As DataRowView = Me.BindingContext(myDataset, Me.ZTableName).Current
+        If sNullToEmpty(row("email")) <> "" Then Exit Sub
+        Dim reader As SqlClient.SqlDataReader = swdbhelper.dbHelper.ExecuteReader(swglobals.gDBConnection1, CommandType.Text, _
+            "SELECT email_address FROM providers WHERE provider_id = @provider_id", New SqlClient.SqlParameter("@provider_id", row("provider_id")))
+        While reader.Read()
+            row("email") = reader("email_address")
+        End While
+        reader.Close()
     End Sub
 
 #End Region

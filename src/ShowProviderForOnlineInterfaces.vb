@@ -104,9 +104,9 @@ Partial Public Class ShowProviderForOnlineInterfaces
         Dim response As String
         ' The same test-mode flag picks the software id in New, so both switch together.
         If melralin.solutions.globals.swglobals.g3DRXTestMode = True Then
-            response = getPostResponse("https://api.3drxcomply.com/TestService.svc/DoctorAdminView", E64, False)
+            response = getPostResponse(g3DRXHost & "/TestService.svc/DoctorAdminView", E64, False)
         Else
-            response = getPostResponse("https://api.3drxcomply.com/PRDAPIService.svc/DoctorAdminView", E64, False)
+            response = getPostResponse(g3DRXHost & "/PRDAPIService.svc/DoctorAdminView", E64, False)
         End If
         ' Only this exact error text counts as failure. Any other response is passed to the
         ' browser as the page address.
@@ -117,7 +117,7 @@ Partial Public Class ShowProviderForOnlineInterfaces
         End If
     End Sub
     Private Sub LaunchBrowser(ByVal url As String)
-        Dim ebsform As Browser = New Browser(url, melralin.solutions.globals.ApplicationId.Chirowrite)
+        Dim ebsform As VendorBrowser = New VendorBrowser(url, 0)
         ebsform.StartPosition = FormStartPosition.CenterScreen
         ebsform.ShowDialog()
     End Sub
