@@ -16,15 +16,23 @@ Namespace Global.melralin.solutions.swfrmStandard
             pnlStandard.Name = "pnlStandard"
             pnlStandard.Dock = DockStyle.Left
             pnlStandard.Width = 80
-            swButtonClose = New swButtonGeneric()
-            swButtonClose.Name = "swButtonClose"
-            swButtonClose.Text = "Close"
-            swButtonClose.Location = New Point(8, 8)
-            swButtonClose.Size = New Size(64, 64)
-            pnlStandard.Controls.Add(swButtonClose)
+            swButtonClose = AddStandardButton("swButtonClose", "Close", 8)
             Controls.Add(pnlStandard)
             myDataset = New DataSet()
         End Sub
+
+        ''' <summary>
+        ''' A button of the left panel, at the given height.
+        ''' </summary>
+        Protected Function AddStandardButton(ByVal name As String, ByVal text As String, ByVal top As Integer) As swButtonGeneric
+            Dim button As New swButtonGeneric()
+            button.Name = name
+            button.Text = text
+            button.Location = New Point(8, top)
+            button.Size = New Size(64, 64)
+            pnlStandard.Controls.Add(button)
+            Return button
+        End Function
 
         Private Sub swButtonClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles swButtonClose.Click
             Close()

@@ -19,12 +19,7 @@ Namespace Global.melralin.solutions.swfrmStandardSave
         Private isNewRow As Boolean
 
         Public Sub New()
-            swButtonSave = New swButtonGeneric()
-            swButtonSave.Name = "swButtonSave"
-            swButtonSave.Text = "Save"
-            swButtonSave.Location = New Point(8, 78)
-            swButtonSave.Size = New Size(64, 64)
-            pnlStandard.Controls.Add(swButtonSave)
+            swButtonSave = AddStandardButton("swButtonSave", "Save", 78)
         End Sub
 
         Public Overridable Function SaveBegin() As Boolean
