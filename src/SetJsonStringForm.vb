@@ -62,8 +62,8 @@ Public Class SetJsonStringForm
     Public Overrides Function ValidateForm() As Boolean
 
         ' Vendors are matched by their display text, so renaming a vendor entry changes which
-        ' checks run.
-        If Me.cmbVendor.Text = "3DRX" Then
+        ' checks run. Both spellings that the vendor choice accepts get the 3DRX checks.
+        If Me.cmbVendor.Text = "3DRX" Or Me.cmbVendor.Text = "3DRx" Then
 
             ' In VB a string equal to Nothing also means an empty string, so a blank field fails
             ' but one holding only spaces passes.

@@ -97,9 +97,10 @@ Partial Public Class ShowProviderForOnlineInterfaces
         Dim iv(15) As Byte
         crypt = New Encrypt()
         ' The JSON is UTF-8 encoded, encrypted with the shared key and turned into a string before
-        ' posting. If MakeJson1 fails, its "Error" result is encrypted and sent like any other
-        ' body.
-        E64 = crypt.ByteArrayToString(crypt.Encrypt(System.Text.Encoding.UTF8.GetBytes(MakeJson1), _
+        ' posting. If MakeJson1 fails, it has shown its message and nothing is sent.
+        Dim json As String = MakeJson1()
+        If json = "Error" Then Exit Sub
+        E64 = crypt.ByteArrayToString(crypt.Encrypt(System.Text.Encoding.UTF8.GetBytes(json), _
                        crypt.GetRijndaelManaged(key)))
         Dim response As String
         ' The same test-mode flag picks the software id in New, so both switch together.
@@ -108,8 +109,9 @@ Partial Public Class ShowProviderForOnlineInterfaces
         Else
             response = getPostResponse(g3DRXHost & "/PRDAPIService.svc/DoctorAdminView", E64, False)
         End If
-        ' Only this exact error text counts as failure. Any other response is passed to the
-        ' browser as the page address.
+        ' A failed request has shown its message and returns Nothing. Only this exact error text
+        ' counts as failure. Any other response is passed to the browser as the page address.
+        If response Is Nothing Then Exit Sub
         If response <> "Error in performing Admin Url operations" Then
             LaunchBrowser(response)
         Else
@@ -144,18 +146,21 @@ Partial Public Class ShowProviderForOnlineInterfaces
             ' is one character but two bytes.
             request.ContentLength = b.Length
             stream = request.GetRequestStream()
-            stream.Write(b, 0, b.Length)
-            stream.Close()
+            Using stream
+                stream.Write(b, 0, b.Length)
+                stream.Close()
+            End Using
 
-            Dim response As System.Net.WebResponse = request.GetResponse()
-            stream = response.GetResponseStream()
+            Using response As System.Net.WebResponse = request.GetResponse()
+                stream = response.GetResponseStream()
 
-            ' Store the response from the server in satement.
-            Dim reader As StreamReader = New StreamReader(stream)
-            Dim statement As String = reader.ReadToEnd
-            reader.Close()
-            stream.Close()
-            getPostResponse = statement
+                ' Store the response from the server in satement.
+                Dim reader As StreamReader = New StreamReader(stream)
+                Dim statement As String = reader.ReadToEnd
+                reader.Close()
+                stream.Close()
+                getPostResponse = statement
+            End Using
         Catch ex As Exception
             ' After this message the function also returns Nothing.
             MsgBox("Error on web request")
@@ -170,13 +175,14 @@ Partial Public Class ShowProviderForOnlineInterfaces
         ' This default stays only if the query returns no row. Each row read overwrites every
         ' field, so with several rows the last one wins.
         Dim ProviderId As String = " ""123"" "
-        Dim UserName As String
+        ' With no row the fields below go as empty JSON strings, so the JSON stays well formed.
+        Dim UserName As String = """"""
         ' practiceID is sent as a JSON string. For example, id 42 becomes "42" with the quotes.
         Dim practicepostfix As String = """" & melralin.solutions.globals.swglobals.gWebServiceProviderId.ToString & """"
-        Dim PracticeName As String
-        Dim PracticeEmail As String
-        Dim UserEmail As String
-        Dim UserPassword As String
+        Dim PracticeName As String = """"""
+        Dim PracticeEmail As String = """"""
+        Dim UserEmail As String = """"""
+        Dim UserPassword As String = """"""
         softwareid = " """ & v3DRXSoftwareID & """ "
         Try
             sss = "SELECT offices.email_address, online_interfaces.provider_user_name, online_interfaces.email interface_email, " & _

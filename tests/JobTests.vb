@@ -74,6 +74,14 @@ Public Class JobTests
         Find(Of swComboBox)(edit, "cmbVendor").SelectedValue = 1
         boxes = Answering(DialogResult.OK, Sub() Click(edit, "swButtonSave"))
         Assert.Contains("Please enter a value for User Name field." & vbCrLf & "Please enter a value for User Password field." & vbCrLf & "Please enter a value for User E-mail field.", boxes.Single())
+        ' The spelling 3DRx, which the vendor choice also accepts, gets the same checks.
+        Sql("UPDATE online_vendor SET vendor_name = @p0 WHERE vendor_id = 1", "3DRx")
+        Try
+            edit = OpenNew(OpenList(), 1)
+            Assert.Contains("Please enter a value for User Name field.", Answering(DialogResult.OK, Sub() Click(edit, "swButtonSave")).Single())
+        Finally
+            Sql("UPDATE online_vendor SET vendor_name = @p0 WHERE vendor_id = 1", "3DRX")
+        End Try
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM online_interfaces")))
     End Sub
 
@@ -164,6 +172,13 @@ Public Class JobTests
         Assert.Equal(2, boxes.Count)
         Assert.Contains("Office information is not complete.", boxes(0))
         Assert.Contains("This vendor is not yet implemented.", boxes(1))
+        ' An unreachable service gives its message and opens no browser.
+        swglobals.g3DRXHost = "http://127.0.0.1:1"
+        boxes = Answering(DialogResult.OK, Sub()
+                                               SelectRow(list, 0)
+                                               Click(list, "btLaunch")
+                                           End Sub)
+        Assert.Contains("Error on web request", boxes.Single())
     End Sub
 
     <Fact>
@@ -191,6 +206,10 @@ Public Class JobTests
         Dim message As String = File.ReadAllText(Directory.GetFiles(mail, "*.eml").Single())
         Assert.Contains("To: gina.hall@patients.example", message)
         Assert.Contains(swglobals.g3DRXHost & "/TestService.svc/PatientPortal?key=" & swglobals.CreateHash("chirowrite1"), message)
+        ' With the service unreachable, no mail goes out.
+        swglobals.g3DRXHost = "http://127.0.0.1:1"
+        Assert.Contains("Error on web request", Answering(DialogResult.OK, Sub() Click(browser, "pbEmail")).Single())
+        Assert.Single(Directory.GetFiles(mail, "*.eml"))
     End Sub
 
 End Class
