@@ -94,7 +94,6 @@ Partial Public Class ShowProviderForOnlineInterfaces
     Private Sub v3DRX()
         Dim crypt As Encrypt
         Dim E64 As String
-        Dim iv(15) As Byte
         crypt = New Encrypt()
         ' The JSON is UTF-8 encoded, encrypted with the shared key and turned into a string before
         ' posting. If MakeJson1 fails, it has shown its message and nothing is sent.
@@ -119,15 +118,15 @@ Partial Public Class ShowProviderForOnlineInterfaces
         End If
     End Sub
     Private Sub LaunchBrowser(ByVal url As String)
-        Dim ebsform As VendorBrowser = New VendorBrowser(url, 0)
-        ebsform.StartPosition = FormStartPosition.CenterScreen
-        ebsform.ShowDialog()
+        Dim browserForm As VendorBrowser = New VendorBrowser(url, 0)
+        browserForm.StartPosition = FormStartPosition.CenterScreen
+        browserForm.ShowDialog()
     End Sub
     Public Function getPostResponse(ByVal requestURL As String, ByVal json As String, ByVal recursive As Boolean) As String
         ' Leaving here returns Nothing, because no result was assigned.
         If requestURL = "" Then
             LogErrorToFile("RCOPIA - POST Missing URL" & vbCrLf & "REQUEST XML: " & _
-              json.ToString & vbCrLf & "----------------------------------------------------------")
+              json & vbCrLf & "----------------------------------------------------------")
             Exit Function
         End If
         Try
@@ -137,10 +136,8 @@ Partial Public Class ShowProviderForOnlineInterfaces
             ' An empty proxy sends the request directly and ignores any system proxy setting.
             request.Proxy = GlobalProxySelection.GetEmptyWebProxy()
             Dim stream As System.IO.Stream
-            Dim s As String
-            s = json
             Dim b() As Byte
-            b = System.Text.Encoding.UTF8.GetBytes(s)
+            b = System.Text.Encoding.UTF8.GetBytes(json)
             request.ContentType = "application/json"
             ' The length must be the UTF-8 byte count, not the character count. For example, "é"
             ' is one character but two bytes.
@@ -154,7 +151,7 @@ Partial Public Class ShowProviderForOnlineInterfaces
             Using response As System.Net.WebResponse = request.GetResponse()
                 stream = response.GetResponseStream()
 
-                ' Store the response from the server in satement.
+                ' Store the response from the server in statement.
                 Dim reader As StreamReader = New StreamReader(stream)
                 Dim statement As String = reader.ReadToEnd
                 reader.Close()
@@ -171,27 +168,27 @@ Partial Public Class ShowProviderForOnlineInterfaces
     Private Function MakeJson1() As String
         Dim reader As SqlClient.SqlDataReader
         Dim softwareid As String
-        Dim sss As String
+        Dim sql As String
         ' This default stays only if the query returns no row. Each row read overwrites every
         ' field, so with several rows the last one wins.
         Dim ProviderId As String = " ""123"" "
         ' With no row the fields below go as empty JSON strings, so the JSON stays well formed.
         Dim UserName As String = """"""
         ' practiceID is sent as a JSON string. For example, id 42 becomes "42" with the quotes.
-        Dim practicepostfix As String = """" & melralin.solutions.globals.swglobals.gWebServiceProviderId.ToString & """"
+        Dim PracticeId As String = """" & melralin.solutions.globals.swglobals.gWebServiceProviderId.ToString & """"
         Dim PracticeName As String = """"""
         Dim PracticeEmail As String = """"""
         Dim UserEmail As String = """"""
         Dim UserPassword As String = """"""
         softwareid = " """ & v3DRXSoftwareID & """ "
         Try
-            sss = "SELECT offices.email_address, online_interfaces.provider_user_name, online_interfaces.email interface_email, " & _
+            sql = "SELECT offices.email_address, online_interfaces.provider_user_name, online_interfaces.email interface_email, " & _
                 "online_interfaces.provider_user_password, offices.name office_name, providers.provider_id " & _
                 "FROM providers, online_interfaces, offices WHERE online_interfaces.online_interface_id = " & _
                 CInt(lvProviders.Items.Item(lvProviders.SelectedIndices.Item(0)).SubItems(0).Text).ToString & _
                 " AND online_interfaces.provider_id = providers.provider_id " & _
                 "AND online_interfaces.office_id = offices.office_id"
-            reader = melralin.solutions.swdbhelper.dbHelper.ExecuteReader(melralin.solutions.globals.swglobals.gDBConnection1, CommandType.Text, sss)
+            reader = melralin.solutions.swdbhelper.dbHelper.ExecuteReader(melralin.solutions.globals.swglobals.gDBConnection1, CommandType.Text, sql)
             While reader.Read
                 ProviderId = """" & melralin.solutions.globals.swglobals.intNullToEmpty(reader("provider_id")).ToString & """"
                 ' Each value is escaped before quoting, so quotes, backslashes or control
@@ -204,15 +201,15 @@ Partial Public Class ShowProviderForOnlineInterfaces
             End While
             reader.Close()
 
-            Dim st As String = "{ ""SoftwareID"":" & softwareid & ",  ""UserId"":" & ProviderId & ",  ""practiceID"":" & practicepostfix & ",  ""PracticeName"":" & PracticeName & _
+            Dim json As String = "{ ""SoftwareID"":" & softwareid & ",  ""UserId"":" & ProviderId & ",  ""practiceID"":" & PracticeId & ",  ""PracticeName"":" & PracticeName & _
                 ",  ""PracticeEmail"":" & PracticeEmail & _
             ",  ""UserName"":" & UserName & ",  ""UserEmail"":" & UserEmail & ",  ""UserPassword"":" & UserPassword & "}"
             ' At any debug level above zero, the whole JSON is shown, including the password.
             If melralin.solutions.globals.swglobals.gSystemDebugLevel > 0 Then
-                MessageBox.Show("json: " & st)
+                MessageBox.Show("json: " & json)
             End If
 
-            MakeJson1 = st
+            MakeJson1 = json
         Catch
             MsgBox("Error making json string")
             MakeJson1 = "Error"
